@@ -160,7 +160,7 @@ Public Class DataCapture
         ElseIf e.KeyCode = Keys.F8 Then
             Close()
         End If
-        e.Handled = True
+        e.Handled = sender IsNot Me
 
     End Sub
 

@@ -58,13 +58,21 @@ Public MustInherit Class FormTest
         Press(f.Controls(box), Keys.Enter)
     End Sub
 
-    ''' <summary>Runs each step, one a timer tick, on the newest open form.</summary>
+    ''' <summary>
+    ''' Runs each step, one a timer tick, on the newest open form. Five seconds after the last step,
+    ''' modal forms still open are cancelled, so that a test fails instead of hanging.
+    ''' </summary>
     Protected Sub Later(ByVal ParamArray steps() As Action(Of Form))
-        If steps.Length = 0 Then Return
-        Dim t As New Timer With {.Interval = 50}
+        Dim t As New Timer With {.Interval = If(steps.Length = 0, 5000, 50)}
         _timers.Add(t)
         AddHandler t.Tick, Sub()
                                t.Stop()
+                               If steps.Length = 0 Then
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                       f.DialogResult = DialogResult.Cancel
+                                   Next
+                                   Return
+                               End If
                                Later(steps.Skip(1).ToArray())
                                steps(0)(Application.OpenForms(Application.OpenForms.Count - 1))
                            End Sub
