@@ -60,7 +60,7 @@ Namespace Atp.Net
 
         Public Function FileExists(ByVal path As String) As Boolean
             Try
-                Call Request(path, WebRequestMethods.Ftp.GetFileSize).Close()
+                Call Request(path, WebRequestMethods.Ftp.GetDateTimestamp).Close()
                 Return True
             Catch ex As WebException When TypeOf ex.Response Is FtpWebResponse AndAlso _
                 DirectCast(ex.Response, FtpWebResponse).StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable
@@ -69,9 +69,13 @@ Namespace Atp.Net
         End Function
 
         Public Sub DownloadFile(ByVal remotePath As String, ByVal localPath As String)
+            ' Mono asks SIZE in ASCII mode, which servers may refuse, so the size is read from the
+            ' listing of the file: the fifth field of a Unix-style line.
             Dim size As Long
-            Using response As FtpWebResponse = Request(remotePath, WebRequestMethods.Ftp.GetFileSize)
-                size = response.ContentLength
+            Using response As FtpWebResponse = Request(remotePath, WebRequestMethods.Ftp.ListDirectoryDetails), _
+                  listing As New StreamReader(response.GetResponseStream())
+                Dim fields() As String = listing.ReadLine().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                If fields.Length > 4 Then Long.TryParse(fields(4), size)
             End Using
             Using response As FtpWebResponse = Request(remotePath, WebRequestMethods.Ftp.DownloadFile), _
                   local As New FileStream(localPath, FileMode.Create)

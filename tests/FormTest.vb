@@ -28,6 +28,7 @@ Public MustInherit Class FormTest
                           VareLine("3003", "Tang", "79.00") & VareLine("4004", "Vater", "129.00") & VareLine("5005", "Drill", "999.00"))
         File.WriteAllText(Folder & "config.txt", "cfg")
         Console.SetOut(Output)
+        Later()
     End Sub
 
     ''' <summary>One 57-byte line of Vare.txt.</summary>
@@ -41,15 +42,18 @@ Public MustInherit Class FormTest
         Return Dorterix.My.MyProject.Forms.Form1
     End Function
 
+    ''' <summary>Hands a window message to the control's own message handling.</summary>
+    Protected Shared Sub Send(ByVal c As Control, ByVal msg As Integer, ByVal wParam As Integer)
+        Try
+            WndProc.Invoke(c, New Object() {Message.Create(c.Handle, msg, New IntPtr(wParam), IntPtr.Zero)})
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Sub
+
     Protected Shared Sub Press(ByVal c As Control, ByVal key As Keys)
-        For Each msg As Integer In {&H100, &H101} ' WM_KEYDOWN, WM_KEYUP
-            Try
-                WndProc.Invoke(c, New Object() {Message.Create(c.Handle, msg, New IntPtr(key), IntPtr.Zero)})
-            Catch ex As TargetInvocationException
-                Throw ex.InnerException
-            End Try
-            If c.IsDisposed Then Return
-        Next
+        Send(c, &H100, key) ' WM_KEYDOWN
+        If Not c.IsDisposed Then Send(c, &H101, key) ' WM_KEYUP
     End Sub
 
     ''' <summary>Types text into a box of the form and presses Enter there.</summary>
@@ -59,22 +63,24 @@ Public MustInherit Class FormTest
     End Sub
 
     ''' <summary>
-    ''' Runs each step, one a timer tick, on the newest open form. Five seconds after the last step,
-    ''' modal forms still open are cancelled, so that a test fails instead of hanging.
+    ''' Runs each step, one a timer tick, on the newest open form once that is modal: a dialog that
+    ''' the code under test waits on. With no steps left, a modal form is cancelled after five
+    ''' seconds, so that a test fails instead of hanging.
     ''' </summary>
     Protected Sub Later(ByVal ParamArray steps() As Action(Of Form))
         Dim t As New Timer With {.Interval = If(steps.Length = 0, 5000, 50)}
         _timers.Add(t)
         AddHandler t.Tick, Sub()
+                               Dim newest = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+                               If newest Is Nothing OrElse Not newest.Modal Then Return
                                t.Stop()
                                If steps.Length = 0 Then
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                       f.DialogResult = DialogResult.Cancel
-                                   Next
-                                   Return
+                                   newest.DialogResult = DialogResult.Cancel
+                                   Later()
+                               Else
+                                   Later(steps.Skip(1).ToArray())
+                                   steps(0)(newest)
                                End If
-                               Later(steps.Skip(1).ToArray())
-                               steps(0)(Application.OpenForms(Application.OpenForms.Count - 1))
                            End Sub
         t.Start()
     End Sub
