@@ -160,13 +160,13 @@ Public Class LoginInfo
         Util.SaveProperty("FtpServer", Me.FtpServer)
         Util.SaveProperty("FtpPort", Me.FtpPort)
         Util.SaveProperty("UserName", Me.UserName)
-        Util.SaveProperty("Password", Me.Password)
+        Util.SaveProperty("Password", Util.Protect(Me.Password))
         Util.SaveProperty("Folder", Me.Folder)
 
         Util.SaveProperty("ProxyServer", Me.ProxyServer)
         Util.SaveProperty("ProxyPort", Me.ProxyPort)
         Util.SaveProperty("ProxyUser", Me.ProxyUser)
-        Util.SaveProperty("ProxyPassword", Me.ProxyPassword)
+        Util.SaveProperty("ProxyPassword", Util.Protect(Me.ProxyPassword))
         ' The enums are stored as their numeric values because LoadConfig reads them back with
         ' GetIntProperty and casts them to the enum type.
         Util.SaveProperty("ProxyType", Fix(Me.ProxyType))
@@ -191,13 +191,13 @@ Public Class LoginInfo
         li.FtpServer = CType(Util.GetProperty("FtpServer", String.Empty), String)
         li.FtpPort = Util.GetIntProperty("FtpPort", 21)
         li.UserName = CType(Util.GetProperty("UserName", String.Empty), String)
-        li.Password = CType(Util.GetProperty("Password", String.Empty), String)
+        li.Password = Util.Unprotect(CType(Util.GetProperty("Password", String.Empty), String))
         li.Folder = CType(Util.GetProperty("Folder", String.Empty), String)
 
         li.ProxyServer = CType(Util.GetProperty("ProxyServer", String.Empty), String)
         li.ProxyPort = Util.GetIntProperty("ProxyPort", 1080)
         li.ProxyUser = CType(Util.GetProperty("ProxyUser", String.Empty), String)
-        li.ProxyPassword = CType(Util.GetProperty("ProxyPassword", String.Empty), String)
+        li.ProxyPassword = Util.Unprotect(CType(Util.GetProperty("ProxyPassword", String.Empty), String))
         li.ProxyType = CType(Util.GetIntProperty("ProxyType", 0), FtpProxyType)
         li.ProxyMethod = CType(Util.GetIntProperty("ProxyMethod", 0), FtpProxyHttpConnectAuthMethod)
 

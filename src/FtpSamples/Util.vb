@@ -35,8 +35,9 @@ Public NotInheritable Class Util
         Try
             ' CreateSubKey opens the key or creates it, so the first save on a new device works.
             ' Failures are ignored.
-            Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
-            reg.SetValue(keyName, value)
+            Using reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
+                reg.SetValue(keyName, value)
+            End Using
         Catch
         End Try
     End Sub
@@ -44,8 +45,9 @@ Public NotInheritable Class Util
     Public Shared Function GetProperty(ByVal keyName As String, ByVal defaultValue As Object) As Object
         Try
             ' Reading also creates the key if it is missing. Any failure returns the default.
-            Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
-            Return reg.GetValue(keyName, defaultValue)
+            Using reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
+                Return reg.GetValue(keyName, defaultValue)
+            End Using
         Catch
             Return defaultValue
         End Try
@@ -57,10 +59,11 @@ Public NotInheritable Class Util
 
     Public Shared Function GetIntProperty(ByVal keyName As String, ByVal defaultValue As Integer) As Integer
         Try
-            Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
-            ' The value goes through ToString, so both string and integer registry values parse.
-            ' Non-numeric text returns the default.
-            Return Int32.Parse(reg.GetValue(keyName, defaultValue).ToString())
+            Using reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
+                ' The value goes through ToString, so both string and integer registry values parse.
+                ' Non-numeric text returns the default.
+                Return Int32.Parse(reg.GetValue(keyName, defaultValue).ToString())
+            End Using
         Catch
             Return defaultValue
         End Try
@@ -68,10 +71,31 @@ Public NotInheritable Class Util
 
     Public Shared Function GetLongProperty(ByVal keyName As String, ByVal defaultValue As Long) As Long
         Try
-            Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
-            Return Int64.Parse(reg.GetValue(keyName, defaultValue).ToString())
+            Using reg As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dorterix\ht")
+                Return Int64.Parse(reg.GetValue(keyName, defaultValue).ToString())
+            End Using
         Catch
             Return defaultValue
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Encrypts a secret for the current user (DPAPI), as Base64 text to store in the registry.
+    ''' </summary>
+    Public Shared Function Protect(ByVal secret As String) As String
+        If secret Is Nothing Then Return Nothing
+        Return Convert.ToBase64String(ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(secret), Nothing, DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>
+    ''' Decrypts what Protect stored. Text that Protect did not make, such as a password that an
+    ''' earlier version stored in clear text, is returned as it is.
+    ''' </summary>
+    Public Shared Function Unprotect(ByVal stored As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(stored), Nothing, DataProtectionScope.CurrentUser))
+        Catch
+            Return stored
         End Try
     End Function
 
