@@ -9,6 +9,7 @@ Partial Class ftp
     Private _info As FtpSamples.LoginInfo
 
     Private ReadOnly _exception As Boolean
+    Private _synchronizing As Boolean
 
 #Region "Disable & Enable GUI"
     Sub EnableGUI()
@@ -32,10 +33,14 @@ Partial Class ftp
     ''' Downloads Vare.txt, then uploads the local Data.txt. The remote file is deleted only after a
     ''' successful download, and the local file only after a successful upload. The helpers report
     ''' their own errors and return False without throwing, so this still returns True in that case.
+    ''' A call made while a synchronization runs (a tap let in by the progress updates' DoEvents)
+    ''' returns False at once, so it cannot start a transfer on the busy connection.
     ''' </summary>
     Public Function Synchronize() As Object
         Dim File As String
 
+        If _synchronizing Then Return False
+        _synchronizing = True
         'Download article file
         Try
             File = txtFolder.Text + "/Vare.txt"
@@ -82,6 +87,8 @@ Partial Class ftp
                 client.Disconnect()
             End If
             Return False
+        Finally
+            _synchronizing = False
         End Try
     End Function
 

@@ -78,8 +78,13 @@ Public Class FtpTests
         Dim menu = ShowMenu()
         Dim setup = ShowSetup(menu, "127.0.0.1", "{port}", "secret")
         Send(setup, &H6, 1) ' WM_ACTIVATE, WA_ACTIVE, as a window manager activates a new window.
-        DirectCast(setup, Dorterix.ftp).MenuItem2.PerformClick()
+        Dim synchronize = DirectCast(setup, Dorterix.ftp).MenuItem2
+        setup.BeginInvoke(New MethodInvoker(AddressOf synchronize.PerformClick)) ' a second tap, queued
+        Later(Answer(DialogResult.OK))
+        synchronize.PerformClick()
         AssertSynchronized()
+        Application.DoEvents() ' Whenever the second tap runs, it starts no second transfer.
+        Assert.Empty(Messages)
         Assert.Equal("Fullført. Frakoblet.", setup.Controls("txtStatus").Text)
         DirectCast(setup, Dorterix.ftp).MenuItem3.PerformClick()
         Assert.False(setup.Visible)
@@ -135,9 +140,13 @@ Public Class FtpTests
             .ProxyType = CType(2, Atp.Net.FtpProxyType), .ProxyMethod = CType(1, Atp.Net.FtpProxyHttpConnectAuthMethod),
             .Certificate = "cert", .SecurityMode = Atp.Net.SecurityMode.Tls, .ClearCommandChannel = True}
         saved.SaveConfig()
+        Assert.NotEqual("p", Util.GetProperty("Password"))
+        Assert.NotEqual("pp", Util.GetProperty("ProxyPassword"))
         Dim loaded = LoginInfo.LoadConfig()
         For Each p In GetType(LoginInfo).GetProperties()
             Assert.Equal(p.GetValue(saved), p.GetValue(loaded))
         Next
+        Util.SaveProperty("Password", "clear") ' as stored before passwords were encrypted
+        Assert.Equal("clear", LoginInfo.LoadConfig().Password)
     End Sub
 End Class
