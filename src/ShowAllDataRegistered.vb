@@ -42,9 +42,14 @@ Public Class ShowAllDataRegistered
             sr = New StreamReader(vfs)
             s = sr.ReadLine
             ListView1.Items.Clear()
-            ' ReadLine returns Nothing at the end of the file, which ends the loop.
-            Do Until s = Nothing
+            ' ReadLine returns Nothing at the end of the file, which ends the loop. An empty line
+            ' is skipped.
+            Do Until s Is Nothing
                 Dim tmp As String = s.ToString
+                If tmp = "" Then
+                    s = sr.ReadLine
+                    Continue Do
+                End If
                 ' Each line must contain a comma. The first field fills Varenr, the second fills
                 ' Antall, and any later fields are ignored.
                 Dim spl() As String = tmp.Split(",")

@@ -17,12 +17,11 @@ Public Class SlettData
             ' This path must match the one ShowAllDataRegistered reads.
             Dim file As String = "\Backup\Dorterix\" + "Data.txt"
             ' File.Delete does not throw when the file is absent, so the success message also
-            ' appears when there was nothing to delete. Any other error is swallowed without a
-            ' message.
+            ' appears when there was nothing to delete. Any other error is shown instead.
             System.IO.File.Delete(file)
             MessageBox.Show("Datafilen er slettet")
         Catch ex As Exception
-
+            MessageBox.Show("Datafilen ble ikke slettet: " & ex.Message)
         End Try
     End Sub
 
