@@ -39,7 +39,7 @@ Public Class DataCapture
         ' a record start. Example: 570 bytes (10 records) gives 285, record 5; going up gives
         ' lower 342, midpoint 456, record 8.
         current = (lower + upper) / 2
-        current -= current Mod CDec(Recordsize)
+        current -= current Mod Recordsize
     End Sub
 
     Private Sub OnGoodRead(ByVal sender As ScannerEngine)
@@ -213,7 +213,7 @@ Public Class DataCapture
     Public Function DoConfirmSave() As Boolean
         'check if we are trying to save an unknown
 
-        Dim result As New DialogResult
+        Dim result As DialogResult
         Dim nextStep As Boolean = True
         ' This relies on the exact label text set by FindInTextFile when an item is not found.
         If lbl_Varebeskrivelse.Text = "Ikke funnet" Then
@@ -232,7 +232,7 @@ Public Class DataCapture
     Public Function FindInTextFile(ByVal s As String) As Object
 
         Dim strFilename As Object = "\Backup\Dorterix\Vare.txt"
-        Dim bufferSize As Integer = 57
+        Dim bufferSize As Integer = Recordsize
 
         ' VB array bounds are inclusive, so this holds 58 bytes, one more than a record.
         Dim readBytes(bufferSize) As Byte
@@ -259,7 +259,7 @@ Public Class DataCapture
             lower = 0
 
             current = (lower + upper) / 2
-            current -= current Mod CDec(Recordsize)
+            current -= current Mod Recordsize
 
             fr.Seek(0, SeekOrigin.Begin)
 
@@ -280,9 +280,9 @@ Public Class DataCapture
                     ' the search takes wrong turns.
                     If currentProduct < s Then
                         'go up in file
-                        getposition(True)
+                        GetPosition(True)
                     Else
-                        getposition(False)
+                        GetPosition(False)
                     End If
                 End If
                 ' The search ends when the range is empty, so a missing key ends the loop without
@@ -312,14 +312,14 @@ Public Class DataCapture
 
         Else
             'not found
-            Dim doneMake As New Beeper
-            doneMake.Beep(100, 3000)
+            Dim beeper As New Beeper
+            beeper.Beep(100, 3000)
 
             lbl_Meldinger.Text = "Vare ikke funnet"
             lbl_Varebeskrivelse.Text = "Ikke funnet"
             lbl_Pris.Text = ""
 
-            doneMake.Dispose()
+            beeper.Dispose()
 
         End If
 
