@@ -75,7 +75,7 @@ Public Class Form1
 
     End Sub
 
-    Dim f As New FSEngine
+    Dim fullScreen As New FSEngine
     Dim logotimer As Short
     Public Config As String
 
@@ -115,22 +115,20 @@ Public Class Form1
         Me.Visible = True
         ' Vare.txt is checked before full screen is switched on. Config.txt is checked after, and
         ' the Closing handler switches full screen off on either exit path.
-        f.InitFullScreen()
+        fullScreen.InitFullScreen()
         If Not System.IO.File.Exists("\Backup\Dorterix\Vare.txt") Then
-            Dim m As DialogResult
-            m = MessageBox.Show("Vare.txt ikke fundet. Programmet lukker", "Fil ikke fundet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("Vare.txt ikke fundet. Programmet lukker", "Fil ikke fundet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Me.Close()
             Me.Dispose()
             ' Exit Sub stops the rest of Load, so neither the config read nor the logo setup runs
             ' on a closing form.
             Exit Sub
         Else
-            f.DoFullScreen(True)
+            fullScreen.DoFullScreen(True)
 
         End If
         If Not System.IO.File.Exists("\backup\dorterix\config.txt") Then
-            Dim m As DialogResult
-            m = MessageBox.Show("Config.txt ikke fundet. Programmet lukker", "Fil ikke fundet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("Config.txt ikke fundet. Programmet lukker", "Fil ikke fundet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Me.Close()
             Me.Dispose()
             Exit Sub
@@ -158,7 +156,7 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        f.DoFullScreen(False)
+        fullScreen.DoFullScreen(False)
     End Sub
 
     Private Sub miDataCapture_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miDataCapture.Click
