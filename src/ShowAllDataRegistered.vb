@@ -22,7 +22,7 @@ Public Class ShowAllDataRegistered
         Dim file As String = "\Backup\Dorterix\" + "Data.txt"
         Dim vfs As FileStream
         Dim sr As StreamReader
-        Dim s As Object
+        Dim s As String
         Dim item As ListViewItem
         Dim li As ListViewItem.ListViewSubItem
 
@@ -45,19 +45,18 @@ Public Class ShowAllDataRegistered
             ' ReadLine returns Nothing at the end of the file, which ends the loop. An empty line
             ' is skipped.
             Do Until s Is Nothing
-                Dim tmp As String = s.ToString
-                If tmp = "" Then
+                If s = "" Then
                     s = sr.ReadLine
                     Continue Do
                 End If
                 ' Each line must contain a comma. The first field fills Varenr, the second fills
                 ' Antall, and any later fields are ignored.
-                Dim spl() As String = tmp.Split(",")
+                Dim spl() As String = s.Split(",")
 
                 item = New ListViewItem()
-                item.SubItems(0).Text = spl(0).ToString
+                item.SubItems(0).Text = spl(0)
                 li = New ListViewItem.ListViewSubItem
-                li.Text = spl(1).ToString
+                li.Text = spl(1)
                 item.SubItems.Add(li)
                 ListView1.Items.Add(item)
                 s = sr.ReadLine

@@ -35,7 +35,7 @@ Public Class SlettData
             Return
         End If
         If (e.KeyCode = Keys.D2 Or e.KeyCode = Keys.Escape) Then
-            MenuItem2_Click(sender, e)
+            miExit_Click(sender, e)
             e.Handled = True
             Return
         End If
@@ -45,7 +45,7 @@ Public Class SlettData
         DoConfirmDeleteData()
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miExit.Click
+    Private Sub miExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miExit.Click
         Me.Close()
     End Sub
 

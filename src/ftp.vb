@@ -37,33 +37,33 @@ Partial Class ftp
     ''' returns False at once, so it cannot start a transfer on the busy connection.
     ''' </summary>
     Public Function Synchronize() As Object
-        Dim File As String
+        Dim fileName As String
 
         If _synchronizing Then Return False
         _synchronizing = True
         'Download article file
         Try
-            File = txtFolder.Text + "/Vare.txt"
+            fileName = txtFolder.Text + "/Vare.txt"
             If client.IsConnected = False Then
                 Connect()
             End If
 
-            If client.FileExists(File) Then
-                If DownloadFile(File) Then
-                    DeleteFile(File)
+            If client.FileExists(fileName) Then
+                If DownloadFile(fileName) Then
+                    DeleteFile(fileName)
                 End If
             End If
 
             'Upload data file if any
-            File = "\Backup\Dorterix\Data.txt"
-            If System.IO.File.Exists(File) Then
+            fileName = "\Backup\Dorterix\Data.txt"
+            If System.IO.File.Exists(fileName) Then
                 ' The connection is checked again before uploading, so that step reconnects if the
                 ' client is no longer connected.
                 If client.IsConnected = False Then
                     Connect()
                 End If
-                If UploadFile(File, txtFolder.Text) Then
-                    System.IO.File.Delete(File)
+                If UploadFile(fileName, txtFolder.Text) Then
+                    System.IO.File.Delete(fileName)
                 End If
             End If
 

@@ -169,13 +169,13 @@ Public Class LoginInfo
         Util.SaveProperty("ProxyPassword", Util.Protect(Me.ProxyPassword))
         ' The enums are stored as their numeric values because LoadConfig reads them back with
         ' GetIntProperty and casts them to the enum type.
-        Util.SaveProperty("ProxyType", Fix(Me.ProxyType))
-        Util.SaveProperty("ProxyMethod", Fix(Me.ProxyMethod))
+        Util.SaveProperty("ProxyType", CInt(Me.ProxyType))
+        Util.SaveProperty("ProxyMethod", CInt(Me.ProxyMethod))
 
         Util.SaveProperty("Certificate", Me.Certificate)
         ' The value name here is "Security", not "SecurityMode". LoadConfig must read the same
         ' name.
-        Util.SaveProperty("Security", Fix(Me.SecurityMode))
+        Util.SaveProperty("Security", CInt(Me.SecurityMode))
         ' LoadConfig reads this back by comparing the stored text with "True". Any other text, or
         ' a missing value, gives False.
         Util.SaveProperty("CCC", Me.ClearCommandChannel)
